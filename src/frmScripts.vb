@@ -1,0 +1,2 @@
+Public Class frmScripts
+End Class
