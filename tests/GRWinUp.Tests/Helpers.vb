@@ -2,14 +2,14 @@ Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-'What the tests share: stubs/ first on PATH, the stand-ins' log, and a form pumped until a condition holds
+'What the tests share: stubs/ first on PATH, the stand-ins' log, the program's files, and frmMain pumped as its timers run
 Public Class JobTest
     Implements IDisposable
 
     Protected Shared ReadOnly Root As String = FindRoot()
     Protected Shared ReadOnly StubLog As String = Path.Combine(Path.GetTempPath(), "gr-winup-tests-stubs.log")
     Protected Shared ReadOnly ExeFolder As String = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
-    Protected ReadOnly Main As frmMain
+    Protected Main As frmMain
 
     Private Shared Function FindRoot() As String
         Dim sFolder As String = AppDomain.CurrentDomain.BaseDirectory
@@ -28,10 +28,15 @@ Public Class JobTest
         File.Delete(StubLog)
         File.Delete(Path.Combine(ExeFolder, "GR WinUp.ini"))
         File.Delete(Path.Combine(ExeFolder, "ErrorLog.txt"))
+    End Sub
+
+    'frmMain as the program shows it
+    Protected Function StartMain() As frmMain
         Main = New frmMain()
         Main.Show()
         Pump(Function() False, 0.2)
-    End Sub
+        Return Main
+    End Function
 
     Public Shared Function Pump(bDone As Func(Of Boolean), dSeconds As Double) As Boolean
         Dim sw As Stopwatch = Stopwatch.StartNew()
@@ -52,8 +57,26 @@ Public Class JobTest
         Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
     End Function
 
+    'The program in a process of its own, for the jobs that end it; its window stands where frmMain_Load puts it
+    Public Shared Function RunProgram(sArguments As String, Optional sHttpProxy As String = "") As Process
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(ExeFolder, "GR WinUp.exe") & """ " & sArguments) With {.UseShellExecute = False}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables("http_proxy") = sHttpProxy
+        Dim p As Process = Process.Start(psi)
+        Xdotool("search --sync --name ""Windows Update Service""")
+        Thread.Sleep(1500)
+        Return p
+    End Function
+
+    Public Shared Sub Xdotool(sArguments As String)
+        Process.Start(New ProcessStartInfo("xdotool", sArguments) With {.UseShellExecute = False}).WaitForExit(20000)
+    End Sub
+
+    Public Shared Sub ClickAt(ptScreen As Point)
+        Xdotool("mousemove " & ptScreen.X & " " & ptScreen.Y & " click 1")
+    End Sub
+
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
-        Main.Close()
-        Main.Dispose()
+        If Main IsNot Nothing Then Main.Dispose()
     End Sub
 End Class
