@@ -7,6 +7,7 @@ Public Class StartTests
         StartMain()
 
         Assert.True(Main.Visible)
+        Assert.Equal(Screen.PrimaryScreen.WorkingArea.Width - Main.Width - 50, Main.Left)
         Assert.Equal("v." & GetType(frmMain).Assembly.GetName().Version.ToString, Main.lblVersion.Text)
         Assert.True(Pump(Function() Main.lblNuGet.Text = "True", 3))
         Assert.Equal(Color.LightGreen, Main.lblNuGet.BackColor)
