@@ -186,46 +186,47 @@ Public Class frmMain
     Private Sub TimerCheckService_Tick(sender As Object, e As EventArgs) Handles TimerCheckService.Tick
         Try
             TimerCheckService.Enabled = False
-            Dim sc As New ServiceController()
-            sc.ServiceName = "wuauserv"
-            lblStartMode.Text = "Not Available"
+            Using sc As New ServiceController()
+                sc.ServiceName = "wuauserv"
+                lblStartMode.Text = "Not Available"
 
-            Const sKey As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\wuauserv"
-            Dim sMode As String = My.Computer.Registry.GetValue(sKey, "Start", "-1")
-            If sMode IsNot Nothing AndAlso sMode <> "-1" Then
-                If sMode = "2" Then
-                    lblStartMode.Text = "Automatique"
-                ElseIf sMode = "3" Then
-                    lblStartMode.Text = "Manual"
-                ElseIf sMode = "4" Then
-                    lblStartMode.Text = "Disabled"
+                Const sKey As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\wuauserv"
+                Dim sMode As String = My.Computer.Registry.GetValue(sKey, "Start", "-1")
+                If sMode IsNot Nothing AndAlso sMode <> "-1" Then
+                    If sMode = "2" Then
+                        lblStartMode.Text = "Automatique"
+                    ElseIf sMode = "3" Then
+                        lblStartMode.Text = "Manual"
+                    ElseIf sMode = "4" Then
+                        lblStartMode.Text = "Disabled"
+                    End If
                 End If
-            End If
 
-            If sc.Status = ServiceControllerStatus.Running Then
-                lblServiceStatus.Text = "Running"
-                lblServiceStatus.BackColor = Color.LightGreen
-            Else
-                lblServiceStatus.Text = "Not Running"
-                lblServiceStatus.BackColor = Color.LightPink
-            End If
-
-            If lblStartMode.Text = "Disabled" Then
-                cmdStart.Enabled = False
-                cmdStop.Enabled = False
-                cmdEnable.Enabled = True
-                cmdDisable.Enabled = False
-            Else
-                cmdEnable.Enabled = False
-                cmdDisable.Enabled = True
                 If sc.Status = ServiceControllerStatus.Running Then
-                    cmdStart.Enabled = False
-                    cmdStop.Enabled = True
+                    lblServiceStatus.Text = "Running"
+                    lblServiceStatus.BackColor = Color.LightGreen
                 Else
-                    cmdStart.Enabled = True
-                    cmdStop.Enabled = False
+                    lblServiceStatus.Text = "Not Running"
+                    lblServiceStatus.BackColor = Color.LightPink
                 End If
-            End If
+
+                If lblStartMode.Text = "Disabled" Then
+                    cmdStart.Enabled = False
+                    cmdStop.Enabled = False
+                    cmdEnable.Enabled = True
+                    cmdDisable.Enabled = False
+                Else
+                    cmdEnable.Enabled = False
+                    cmdDisable.Enabled = True
+                    If sc.Status = ServiceControllerStatus.Running Then
+                        cmdStart.Enabled = False
+                        cmdStop.Enabled = True
+                    Else
+                        cmdStart.Enabled = True
+                        cmdStop.Enabled = False
+                    End If
+                End If
+            End Using
 
             TimerCheckService.Enabled = True
         Catch ex As Exception
@@ -362,16 +363,18 @@ Public Class frmMain
         Try
 
             sReturnResult = ""
-            Dim myprocess As New Process()
-            myprocess.StartInfo.FileName = "powershell.exe"
-            myprocess.StartInfo.Arguments = sScriptStringOrFile 'Input parameters to console application
-            myprocess.StartInfo.RedirectStandardOutput = True
-            myprocess.StartInfo.RedirectStandardError = True
-            myprocess.StartInfo.UseShellExecute = False
-            myprocess.StartInfo.CreateNoWindow = bShowWindow
-            myprocess.Start()
-            sReturnResult = myprocess.StandardOutput.ReadToEnd()
-            sReturnErrors = myprocess.StandardError.ReadToEnd()
+            Using myprocess As New Process()
+                myprocess.StartInfo.FileName = "powershell.exe"
+                myprocess.StartInfo.Arguments = sScriptStringOrFile 'Input parameters to console application
+                myprocess.StartInfo.RedirectStandardOutput = True
+                myprocess.StartInfo.RedirectStandardError = True
+                myprocess.StartInfo.UseShellExecute = False
+                myprocess.StartInfo.CreateNoWindow = Not bShowWindow
+                myprocess.Start()
+                Dim tErrors As Tasks.Task(Of String) = myprocess.StandardError.ReadToEndAsync()
+                sReturnResult = myprocess.StandardOutput.ReadToEnd()
+                sReturnErrors = tErrors.Result
+            End Using
 
             If sReturnErrors = "" Then
                 RunPowerShellScriptAndReturnResult = True
@@ -512,7 +515,7 @@ Public Class frmMain
                 bFileWorked = False
                 Dim client As New System.Net.WebClient
 
-                client.DownloadFile("http://downloads.example/zips/Tools/RENRAVO-WinUp/RENRAVO-WinUp_Install.exe", msTargetForDownloadUpdateFile)
+                client.DownloadFile("https://downloads.example/zips/Tools/RENRAVO-WinUp/RENRAVO-WinUp_Install.exe", msTargetForDownloadUpdateFile)
                 client.Dispose()
                 client = Nothing
                 Wait(1)

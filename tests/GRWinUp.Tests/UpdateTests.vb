@@ -21,6 +21,19 @@ Public Class UpdateTests
         Assert.Equal("sc.exe config wuauserv start= auto", StubCalls()(0))
         Assert.Equal(2, StubCalls().Count(Function(s) s.StartsWith("powershell.exe Get-WindowsUpdate")))
         Assert.Contains("modService" & vbTab & "ServiceControl" & vbTab & "wuauserv Start_e: ", ErrorLog())
+
+        'A command that writes much to its error stream is read to its end, without waiting on it
+        Dim sFlood As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gr-winup-tests-flood")).FullName
+        File.WriteAllText(Path.Combine(sFlood, "powershell.exe"), "#!/bin/sh" & vbLf & "timeout 10 seq 40000 >&2" & vbLf & "echo written: $?" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(sFlood, "powershell.exe")).WaitForExit()
+        Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
+        Try
+            Environment.SetEnvironmentVariable("PATH", sFlood & ":" & sPath)
+            Main.cmdUpdateWithPowerShell.PerformClick()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sPath)
+        End Try
+        Assert.StartsWith("written: 0" & vbLf, Main.txtResult.Text)
     End Sub
 
     <Fact>
@@ -64,30 +77,62 @@ Public Class UpdateTests
         Dim sInstaller As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "RENRAVO-WinUp_Install.exe")
         File.Delete(sInstaller)
 
-        'The download server: one answer on this machine, reached as the http_proxy setting says
+        'The download server: a proxy on this machine, as the http_proxy setting says, that opens the tunnel and answers over TLS
+        'as downloads.example, with a certificate that the program's Mono trusts through XDG_CONFIG_HOME
+        Dim sCerts As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gr-winup-tests-certs")).FullName
+        Openssl("req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=downloads.example -addext subjectAltName=DNS:downloads.example -keyout key.pem -out cert.pem", sCerts)
+        Openssl("pkcs12 -export -in cert.pem -inkey key.pem -out cert.pfx -passout pass: -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1", sCerts)
+        Dim sTrust As String = Directory.CreateDirectory(Path.Combine(sCerts, ".mono/new-certs/Trust")).FullName
+        File.Copy(Path.Combine(sCerts, "cert.pem"), Path.Combine(sTrust, Openssl("x509 -subject_hash -noout -in cert.pem", sCerts).Trim() & ".0"), True)
+        Dim oCertificate As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(sCerts, "cert.pfx"), "")
+
         Dim oServer As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         oServer.Start()
+        Dim sConnect As String = Nothing
         Dim sRequest As String = Nothing
         Dim tServer As Threading.Tasks.Task = Threading.Tasks.Task.Run(
             Sub()
                 Using oClient As Net.Sockets.TcpClient = oServer.AcceptTcpClient(), oStream As Net.Sockets.NetworkStream = oClient.GetStream()
-                    Dim oReader As New StreamReader(oStream)
-                    sRequest = oReader.ReadLine()
-                    Do Until oReader.ReadLine() = ""
-                    Loop
-                    Dim aAnswer As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: 9" & vbCrLf & vbCrLf & "installer")
-                    oStream.Write(aAnswer, 0, aAnswer.Length)
+                    sConnect = ReadHead(oStream)
+                    Dim aTunnel As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
+                    oStream.Write(aTunnel, 0, aTunnel.Length)
+                    Using oTls As New Net.Security.SslStream(oStream)
+                        oTls.AuthenticateAsServer(oCertificate)
+                        sRequest = ReadHead(oTls)
+                        Dim aAnswer As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: 9" & vbCrLf & vbCrLf & "installer")
+                        oTls.Write(aAnswer, 0, aAnswer.Length)
+                    End Using
                 End Using
             End Sub)
 
+        Dim sConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sCerts)
         Using p As Process = RunProgram("", "http://127.0.0.1:" & CType(oServer.LocalEndpoint, Net.IPEndPoint).Port)
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sConfig)
             ClickAt(ptItem)
             Assert.True(p.WaitForExit(20000))
         End Using
         oServer.Stop()
+        Directory.Delete(sCerts, True)
 
-        Assert.Equal("GET http://downloads.example/zips/Tools/RENRAVO-WinUp/RENRAVO-WinUp_Install.exe HTTP/1.1", sRequest)
+        Assert.Equal("CONNECT downloads.example:443 HTTP/1.1", sConnect)
+        Assert.Equal("GET /zips/Tools/RENRAVO-WinUp/RENRAVO-WinUp_Install.exe HTTP/1.1", sRequest)
         Assert.Equal("installer", File.ReadAllText(sInstaller))
         Assert.Contains(StubCalls(), Function(s) s.StartsWith("explorer.exe ") AndAlso s.EndsWith("RENRAVO-WinUp_Install.exe"))
     End Sub
+
+    'The first line of a request; the rest of its head is read past
+    Private Shared Function ReadHead(oStream As Stream) As String
+        Dim oReader As New StreamReader(oStream)
+        ReadHead = oReader.ReadLine()
+        Do Until oReader.ReadLine() = ""
+        Loop
+    End Function
+
+    Private Shared Function Openssl(sArguments As String, sFolder As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("openssl", sArguments) With {.UseShellExecute = False, .WorkingDirectory = sFolder, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Openssl = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+        End Using
+    End Function
 End Class
