@@ -58,15 +58,27 @@ Public Class JobTest
     End Function
 
     'The program in a process of its own, for the jobs that end it; its window stands where frmMain_Load puts it
-    Public Shared Function RunProgram(sArguments As String, Optional sHttpProxy As String = "") As Process
+    Public Shared Function RunProgram(sArguments As String, Optional sHttpProxy As String = "", Optional sConfigHome As String = Nothing) As Process
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(ExeFolder, "GR WinUp.exe") & """ " & sArguments) With {.UseShellExecute = False}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("http_proxy") = sHttpProxy
+        If sConfigHome IsNot Nothing Then psi.EnvironmentVariables("XDG_CONFIG_HOME") = sConfigHome
         Dim p As Process = Process.Start(psi)
         Xdotool("search --sync --name ""Windows Update Service""")
         Thread.Sleep(1500)
         Return p
     End Function
+
+    'PATH set for one action of the program in this process, and put back after it
+    Public Shared Sub WithPath(sPath As String, oAction As Action)
+        Dim sOldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Try
+            Environment.SetEnvironmentVariable("PATH", sPath)
+            oAction()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sOldPath)
+        End Try
+    End Sub
 
     Public Shared Sub Xdotool(sArguments As String)
         Process.Start(New ProcessStartInfo("xdotool", sArguments) With {.UseShellExecute = False}).WaitForExit(20000)

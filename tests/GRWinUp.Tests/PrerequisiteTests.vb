@@ -16,14 +16,10 @@ Public Class PrerequisiteTests
 
     <Fact>
     Public Sub AStepFailsWhenPowerShellIsMissing()
-        Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
-        Try
-            Environment.SetEnvironmentVariable("PATH", "/nowhere")
-            StartMain()
-            Main.ToolStripMenuItem2.PerformClick()
-        Finally
-            Environment.SetEnvironmentVariable("PATH", sPath)
-        End Try
+        WithPath("/nowhere", Sub()
+                                 StartMain()
+                                 Main.ToolStripMenuItem2.PerformClick()
+                             End Sub)
 
         Assert.Contains("RunPowerShellScriptAndReturnResult", ErrorLog())
         Assert.Equal("False", ReadIni("Settings", "mbExecutionPolicy", "False", ""))

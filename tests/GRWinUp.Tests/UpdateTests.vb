@@ -26,13 +26,7 @@ Public Class UpdateTests
         Dim sFlood As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gr-winup-tests-flood")).FullName
         File.WriteAllText(Path.Combine(sFlood, "powershell.exe"), "#!/bin/sh" & vbLf & "timeout 10 seq 40000 >&2" & vbLf & "echo written: $?" & vbLf)
         Process.Start("chmod", "+x " & Path.Combine(sFlood, "powershell.exe")).WaitForExit()
-        Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
-        Try
-            Environment.SetEnvironmentVariable("PATH", sFlood & ":" & sPath)
-            Main.cmdUpdateWithPowerShell.PerformClick()
-        Finally
-            Environment.SetEnvironmentVariable("PATH", sPath)
-        End Try
+        WithPath(sFlood & ":" & Environment.GetEnvironmentVariable("PATH"), AddressOf Main.cmdUpdateWithPowerShell.PerformClick)
         Assert.StartsWith("written: 0" & vbLf, Main.txtResult.Text)
     End Sub
 
@@ -105,10 +99,7 @@ Public Class UpdateTests
                 End Using
             End Sub)
 
-        Dim sConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sCerts)
-        Using p As Process = RunProgram("", "http://127.0.0.1:" & CType(oServer.LocalEndpoint, Net.IPEndPoint).Port)
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sConfig)
+        Using p As Process = RunProgram("", "http://127.0.0.1:" & CType(oServer.LocalEndpoint, Net.IPEndPoint).Port, sCerts)
             ClickAt(ptItem)
             Assert.True(p.WaitForExit(20000))
         End Using
@@ -130,7 +121,7 @@ Public Class UpdateTests
     End Function
 
     Private Shared Function Openssl(sArguments As String, sFolder As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("openssl", sArguments) With {.UseShellExecute = False, .WorkingDirectory = sFolder, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Using p As Process = Process.Start(New ProcessStartInfo("openssl", sArguments) With {.UseShellExecute = False, .WorkingDirectory = sFolder, .RedirectStandardOutput = True})
             Openssl = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
         End Using
