@@ -560,7 +560,7 @@ Public Class frmMain
     Private Sub TimerScheduledTask_Tick(sender As Object, e As EventArgs) Handles TimerScheduledTask.Tick
         Try
             Using ts As New TaskService()
-                Dim schedTask As Microsoft.Win32.TaskScheduler.Task = ts.GetTask("\Zaldatia\" & modTaskScheduler.gsTaskName)
+                Dim schedTask As Microsoft.Win32.TaskScheduler.Task = ts.GetTask(modTaskScheduler.gsTaskPath & modTaskScheduler.gsTaskName)
                 If schedTask Is Nothing Then
                     cmdScheduleToolStripMenuItem.BackColor = SystemColors.Control
                 Else
