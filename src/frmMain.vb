@@ -335,8 +335,8 @@ Public Class frmMain
             TimerReboot.Enabled = False
 
             Using regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\Auto Update")
-                Dim aValueNames As String() = regKey.GetSubKeyNames()
-                For Each sKey As String In aValueNames
+                Dim aSubKeyNames As String() = regKey.GetSubKeyNames()
+                For Each sKey As String In aSubKeyNames
                     If sKey.Contains("RebootRequired") Then
                         lblRestartRequired.Text = "A Restart is Required"
                         GroupBox1.Enabled = True
